@@ -17,6 +17,7 @@ Public NotInheritable Class MainPage
     ''' myFrame spans rows 1 and 2, so showing it covers the country list and the entries.
     ''' </summary>
     Private Sub GridView1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles GridView1.SelectionChanged
+        If GridView1.SelectedItem Is Nothing Then Return
         myFrame.Visibility = Windows.UI.Xaml.Visibility.Visible
         Dim selectedTourist As TouristInfo = CType(GridView1.SelectedItem, TouristInfo)
         Dim url As String = selectedTourist.url
@@ -36,6 +37,6 @@ Public NotInheritable Class MainPage
         Dim selected = CType(CType(ComboBox1.SelectedItem, ComboBoxItem).Content, String)
         xmlStr = Await client.GetStringAsync(New Uri("http://www.geonames.org/search?q=" + selected))
 
-        TouristInfo.ParseRecords(xmlStr)
+        GridView1.ItemsSource = TouristInfo.ParseRecords(xmlStr)
     End Sub
 End Class
