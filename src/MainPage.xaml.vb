@@ -35,8 +35,16 @@ Public NotInheritable Class MainPage
         Dim client As HttpClient = New HttpClient
         ' Items must be ComboBoxItem with string Content, or this cast fails.
         Dim selected = CType(CType(ComboBox1.SelectedItem, ComboBoxItem).Content, String)
-        xmlStr = Await client.GetStringAsync(New Uri("http://www.geonames.org/search?q=" + selected))
+        ' A failed fetch or a reply that isn't well-formed XML empties the grid instead of ending the app.
+        Try
+            xmlStr = Await client.GetStringAsync(New Uri("http://www.geonames.org/search?q=" + selected))
 
-        GridView1.ItemsSource = TouristInfo.ParseRecords(xmlStr)
+            GridView1.ItemsSource = TouristInfo.ParseRecords(xmlStr)
+        Catch ex As Exception When TypeOf ex Is HttpRequestException OrElse TypeOf ex Is TaskCanceledException OrElse
+                                   TypeOf ex Is Xml.XmlException
+            GridView1.ItemsSource = Nothing
+        Finally
+            client.Dispose()
+        End Try
     End Sub
 End Class

@@ -36,7 +36,7 @@ Public Class TouristInfo
                             name = record.Value
                         End If
 
-                        If record.Attribute(XName.Get("title")) IsNot Nothing AndAlso record.Attribute(XName.Get("href")).Value.StartsWith("/wikipedia") Then
+                        If record.Attribute(XName.Get("title")) IsNot Nothing AndAlso record.Attribute(XName.Get("href")) IsNot Nothing AndAlso record.Attribute(XName.Get("href")).Value.StartsWith("/wikipedia") Then
                             name = record.Value
                         End If
 

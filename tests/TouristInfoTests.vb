@@ -2,7 +2,7 @@ Public Class TouristInfoTests
     <Fact>
     Public Sub ParseRecordsTurnsEachPaddedDivIntoAnEntry()
         Dim page = "<html><body>" +
-            "<div style=""padding:3px""><a href=""/wikipedia/Paris"" title=""Paris"">Paris</a>" +
+            "<div style=""padding:3px""><a href=""/wikipedia/Paris"" title=""Paris"">Paris</a><img title=""Flag""/>" +
             "<span>Capital of France</span><small>www.paris.fr</small></div>" +
             "<div style=""padding:3px""><a href=""/country/Italy"">Italy</a></div>" +
             "<div style=""padding:5px""><a href=""/country/Japan"">Japan</a></div>" +
