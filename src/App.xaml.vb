@@ -12,8 +12,6 @@ Public NotInheritable Class App
 
         If rootFrame Is Nothing Then
             rootFrame = New Frame()
-            If args.PreviousExecutionState = ApplicationExecutionState.Terminated Then
-            End If
             Window.Current.Content = rootFrame
         End If
 
