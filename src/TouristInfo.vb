@@ -17,10 +17,9 @@ Public Class TouristInfo
             If link.Name.LocalName = "div" And link.HasAttributes Then
                 ' Each div whose style contains "padding:3px" yields one entry.
                 If link.Attribute(XName.Get("style")) IsNot Nothing AndAlso link.Attribute(XName.Get("style")).Value.Contains("padding:3px") Then
-                    Dim element As XElement = link
-                    Dim RecordsContent = From a In element.Descendants
+                    Dim RecordsContent = From a In link.Descendants
 
-                    Debug.WriteLine(element.Value + "end")
+                    Debug.WriteLine(link.Value + "end")
                     Dim url As String = String.Empty
                     Dim name As String = String.Empty
                     Dim description As String = String.Empty
